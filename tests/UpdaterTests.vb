@@ -35,6 +35,7 @@ Public Class UpdaterTests
         Loop
     End Sub
 
+    ' Waits for a message box of the updater (a window named SharezUpdater) and returns its id.
     Shared Function Box() As String
         Dim found As String = ""
         WaitUntil(Function()
@@ -54,9 +55,11 @@ Public Class UpdaterTests
         Return If(File.Exists(Folder + "started.txt"), File.ReadAllText(Folder + "started.txt"), "")
     End Function
 
-    Sub AssertExitsHavingStartedNothing()
+    ' Waits for the updater's exit, then for what it started ("" for nothing) to note its start.
+    Sub AssertExitsHavingStarted(program As String)
         Assert.True(Updater.WaitForExit(30000))
-        Assert.Equal("", Started())
+        If program <> "" Then WaitUntil(Function() Started() <> "")
+        Assert.Equal(program, Started().TrimEnd())
     End Sub
 
     <Fact>
@@ -72,9 +75,7 @@ Public Class UpdaterTests
         Dim found As String = Box()
         Assert.Equal(2, XDoTool("search", "--onlyvisible", "--name", "^12.02$").Split(vbLf).Length)
         Answer(found)
-        Assert.True(Updater.WaitForExit(30000))
-        WaitUntil(Function() Started() <> "")
-        Assert.Equal("Sharez.exe" + vbLf, Started())
+        AssertExitsHavingStarted("Sharez.exe")
     End Sub
 
     <Fact>
@@ -82,30 +83,28 @@ Public Class UpdaterTests
         Start("OPLNP", StandIn)
         Answer(Box())
         Answer(Box())
-        AssertExitsHavingStartedNothing()
+        AssertExitsHavingStarted("")
     End Sub
 
     <Fact>
     Sub NoVersionPageShowsError907()
         Start("OPLNO", StandIn, page:=False)
         Answer(Box())
-        AssertExitsHavingStartedNothing()
+        AssertExitsHavingStarted("")
     End Sub
 
     <Fact>
     Sub OtherVersionDownloadsAndStartsUpdate()
         Start("OPLNO", StandIn)
-        Assert.True(Updater.WaitForExit(30000))
+        AssertExitsHavingStarted("update.exe")
         Assert.Equal(StandIn, File.ReadAllBytes(Folder + "update.exe"))
-        WaitUntil(Function() Started() <> "")
-        Assert.Equal("update.exe" + vbLf, Started())
     End Sub
 
     <Fact>
     Sub NoUpdateOnServerShowsError906()
         Start("OPLNO", Nothing)
         Answer(Box())
-        AssertExitsHavingStartedNothing()
+        AssertExitsHavingStarted("")
     End Sub
 
     <Fact>
@@ -113,7 +112,7 @@ Public Class UpdaterTests
         Dim notAProgram As Byte() = Text.Encoding.ASCII.GetBytes("no program")
         Start("OPLNO", notAProgram)
         Answer(Box())
-        AssertExitsHavingStartedNothing()
+        AssertExitsHavingStarted("")
         Assert.Equal(notAProgram, File.ReadAllBytes(Folder + "update.exe"))
     End Sub
 
@@ -123,7 +122,7 @@ Public Class UpdaterTests
         Start("OPLNO", large)
         WaitUntil(Function() File.Exists(Folder + "update.exe"))
         XDoTool("search", "--onlyvisible", "--name", "^X$", "mousemove", "--window", "%1", "5", "5", "click", "1")
-        AssertExitsHavingStartedNothing()
+        AssertExitsHavingStarted("")
         Assert.True(New FileInfo(Folder + "update.exe").Length < large.Length)
     End Sub
 
