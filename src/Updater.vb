@@ -7,7 +7,7 @@ Public Class Updater
     Dim NewVersion As String
     Dim UpdateDone As Integer = 0
 
-    Public Sub Decyrpt()
+    Public Sub Decrypt()
 
         Try
 
@@ -35,7 +35,7 @@ Public Class Updater
         WebBrowser1.Navigate("https://www.updates.example/sharez/app/version.html")
         WebBrowser1.Refresh(WebBrowserRefreshOption.Completely)
         WebBrowser1.Navigate("https://www.updates.example/sharez/app/version.html")
-        Decyrpt()
+        Decrypt()
         TimerCheckDownload.Start()
 
     End Sub
