@@ -12,9 +12,9 @@ Public Class Updater
         Try
 
             LabelCurrentVersion.Text = ""
-            Dim Cakeyorf As String = My.Computer.FileSystem.ReadAllText(My.Computer.FileSystem.CurrentDirectory + "\conf_check")
+            Dim EncryptedVersion As String = My.Computer.FileSystem.ReadAllText(My.Computer.FileSystem.CurrentDirectory + "\conf_check")
 
-            For Each T As String In Cakeyorf
+            For Each T As String In EncryptedVersion
                 Me.CurrentVersion += Chr(Asc(T) - Me.EncryptionFactor)
 
             Next
